@@ -26,7 +26,7 @@ Public Class JAlterarPassword
     Public Sub PopulateForm(ByVal userNameLog As String, ByVal login As String, cUser As MembershipUser, onConfirmAction As Action(Of String), ByVal canSave As Boolean, onCloseWithoutSave As Action, Optional titulo As String = "EDITAR PASSWORD", Optional info As String = "")
         Me.Text = titulo
         _onConfirmAction = onConfirmAction
-        alterarControl.PopulateForm(userNameLog, login, cUser, AddressOf CloseOnSave, canSave, True)
+        alterarControl.PopulateForm(userNameLog, login, cUser, AddressOf CloseOnSave, canSave, True, info)
         _onCloseWithoutSave = onCloseWithoutSave
     End Sub
 
