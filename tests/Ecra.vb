@@ -20,7 +20,10 @@ Public MustInherit Class Ecra
     Public Sub New()
         File.WriteAllText(Ficheiro, "<dados><utilizador id=""1"" login=""ana"" email=""ana.silva@escola.pt"" /><utilizador id=""2"" login=""rui"" /></dados>")
         CallBacks.OnShowMessage = Sub(m) Mensagens.Add(m.Msg)
-        CallBacks.OnShowMessageYesOrNo = Sub(m) If RespostaSim Then m.OnYes.Invoke() Else m.OnNo.Invoke()
+        CallBacks.OnShowMessageYesOrNo = Sub(m)
+                                             Mensagens.Add(m.Msg)
+                                             If RespostaSim Then m.OnYes.Invoke() Else m.OnNo.Invoke()
+                                         End Sub
         CallBacks.OnSendEmail = Function(p)
                                     SyncLock Emails
                                         Emails.Add(p)
