@@ -24,7 +24,11 @@ Namespace MilaLia.Utilizadores
             SyncLock _lock
                 Dim dados = If(File.Exists(caminho), XElement.Load(caminho), New XElement("dados"))
                 Dim r = fn(dados)
-                If gravar Then dados.Save(caminho)
+                If gravar Then
+                    ' Written aside and renamed over, so that a reader never meets a half-written file.
+                    dados.Save(caminho & ".tmp")
+                    If File.Exists(caminho) Then File.Replace(caminho & ".tmp", caminho, Nothing) Else File.Move(caminho & ".tmp", caminho)
+                End If
                 Return r
             End SyncLock
         End Function
