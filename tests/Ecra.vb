@@ -55,14 +55,11 @@ Public MustInherit Class Ecra
         End Using
     End Function
 
-    ''' <summary>Waits for what a screen does on its own task (the store file may be half written meanwhile).</summary>
+    ''' <summary>Waits for what a screen does on its own task.</summary>
     Protected Shared Sub Esperar(condicao As Func(Of Boolean))
         Dim fim = Date.Now.AddSeconds(10)
         Do
-            Try
-                If condicao() Then Return
-            Catch ex As Xml.XmlException When Date.Now < fim
-            End Try
+            If condicao() Then Return
             Thread.Sleep(20)
         Loop While Date.Now < fim
         Assert.True(condicao())
