@@ -33,7 +33,7 @@ Module Exemplo
                 f.Populate(args(1), Sub(r) Console.WriteLine($"Password recuperada: {r.Username} / {r.Password}"))
                 f.Show()
                 Procurar(Of Button)(f, "btnEnviarCodigo").PerformClick()
-                Do While Procurar(Of Panel)(f, "pnlValidarCodigo").Visible
+                Do While Procurar(Of Panel)(f, "pnlValidarCodigo")?.Visible
                     Console.WriteLine(Procurar(Of Label)(f, "lblInfoValidar").Text)
                     Console.Write("Código: ")
                     Dim codigo = Console.ReadLine()
@@ -41,7 +41,7 @@ Module Exemplo
                     Procurar(Of MaskedTextBox)(f, "MaskedTextBox1").Text = codigo
                     Procurar(Of Button)(f, "btnValidarCodigo").PerformClick()
                 Loop
-                If Procurar(Of Panel)(f, "pnlInfo").Visible Then Console.WriteLine(Procurar(Of Label)(f, "lblInfo").Text)
+                If Procurar(Of Panel)(f, "pnlInfo")?.Visible Then Console.WriteLine(Procurar(Of Label)(f, "lblInfo").Text)
                 DigitarPassword(f)
             Case "regras"
                 Dim f As New PasswordConfig With {.OnConfirmAction = Sub() Console.WriteLine("Regras gravadas."),
