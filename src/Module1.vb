@@ -79,7 +79,7 @@ Public Class Utils
     End Function
 
     Public Shared Function IsInteger(Valor As String) As Boolean
-        Return CInteger(Valor, 0) <> Nothing
+        Return Integer.TryParse(Trim(Valor), 0)
     End Function
 
     Public Shared Function CInteger(Valor As String, ifCant As Integer) As Integer

@@ -6,6 +6,7 @@ Module UIExtensions
     ''' Disposes descendants depth-first, then clears the parent. Every exception is swallowed, so a
     ''' failure leaves the remaining children in place silently.
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension>
     Public Sub DisposeChildren(ByVal control As Control)
         Try
             ' Copied to a list because disposing children changes Controls while it is being

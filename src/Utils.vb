@@ -29,8 +29,7 @@ Public Class Utils
         Return CInteger(Valor, 0)
     End Function
     Public Shared Function IsInteger(Valor As String) As Boolean
-        ' Zero is the failure sentinel, so "0" returns False while " 12 " returns True.
-        Return CInteger(Valor, 0) <> 0
+        Return Int32.TryParse(Trim(Valor), 0)
     End Function
     Public Shared Function CInteger(Valor As String, ifCant As Integer) As Integer
         Dim result As Integer = ifCant
