@@ -128,14 +128,14 @@ Public Class JRecuperarPassword
         Me.Width = 480
         Me.Height = 200
 
-        Dim _user As MembershipUser = MilaLia.Utilizadores.Utilizadores.GalmelioMembership.GetUser(_login)
+        Dim user As MembershipUser = MilaLia.Utilizadores.Utilizadores.GalmelioMembership.GetUser(_login)
 
-        Dim jpept As AlterarPassword = New AlterarPassword()
-        jpept.PopulateForm("", _login, _user, AddressOf CloseMeValid, True, True, "Defina uma nova password.")
-        jpept.Dock = DockStyle.Top
+        Dim alterarControl As New AlterarPassword()
+        alterarControl.PopulateForm("", _login, user, AddressOf CloseMeValid, True, True, "Defina uma nova password.")
+        alterarControl.Dock = DockStyle.Top
 
         Me.Controls.Clear()
-        Me.Controls.Add(jpept)
+        Me.Controls.Add(alterarControl)
 
     End Sub
 
@@ -151,19 +151,19 @@ Public Class JRecuperarPassword
             Return
         End If
 
-        Dim _user As MembershipUser = MilaLia.Utilizadores.Utilizadores.GalmelioMembership.GetUser(_login)
+        Dim user As MembershipUser = MilaLia.Utilizadores.Utilizadores.GalmelioMembership.GetUser(_login)
 
-        If _user Is Nothing Then
+        If user Is Nothing Then
             Utils.ShowMessageBox("O nome de utilizador fornecido não existe", "ERRO")
             Return
         End If
 
-        If String.IsNullOrWhiteSpace(_user.Email) Then
+        If String.IsNullOrWhiteSpace(user.Email) Then
             GoToErro("O email associado ao utilizador não é válido")
             Return
         End If
 
-        Dim msg As String = TrySendEmailCodigo(_user.Email)
+        Dim msg As String = TrySendEmailCodigo(user.Email)
 
         ' Any non-blank result counts as failure, whether it is the callback's reply or the text
         ' of an exception.
@@ -175,7 +175,7 @@ Public Class JRecuperarPassword
         If _infoValidarFormato Is Nothing Then
             _infoValidarFormato = lblInfoValidar.Text
         End If
-        lblInfoValidar.Text = String.Format(_infoValidarFormato, MaskEmailForDisplay(_user.Email), _minutosCodigo.ToString("#0") & " minutos")
+        lblInfoValidar.Text = String.Format(_infoValidarFormato, MaskEmailForDisplay(user.Email), _minutosCodigo.ToString("#0") & " minutos")
         GoToValidateCodigo()
 
     End Sub
@@ -199,11 +199,11 @@ Public Class JRecuperarPassword
 
         Dim codigo As String = PasswordService.GerarCodigoVerificacao()
 
-        Dim ass As String = "Recuperação de password no sistema Galmelio"
+        Dim assunto As String = "Recuperação de password no sistema Galmelio"
         Dim msg As String = $"Código de verificação: <b>{codigo}</b>"
 
         Try
-            r = CallBacks.OnSendEmail(New CallBacks.SendEmailParam() With {.Assunto = ass, .Msg = msg, .DestEmail = email})
+            r = CallBacks.OnSendEmail(New CallBacks.SendEmailParam() With {.Assunto = assunto, .Msg = msg, .DestEmail = email})
             _codigo = CInt(codigo)
             _data = Date.Now.AddMinutes(_minutosCodigo)
         Catch ex As Exception
@@ -228,7 +228,7 @@ Public Class JRecuperarPassword
     Private Sub CloseMeValid(ByVal newPwd As String)
         CloseMe()
         If Not _onConfirmAction Is Nothing Then
-            _onConfirmAction(New PasswordRecoveryResult() With {.Username = _login, .[Password] = newPwd})
+            _onConfirmAction(New PasswordRecoveryResult() With {.Username = _login, .Password = newPwd})
         End If
     End Sub
 
