@@ -137,7 +137,7 @@ Public Class PasswordConfig
         Me.Dispose()
     End Sub
 
-    Private Sub JAlterarPassword_FormClosed(ByVal sender As Object, ByVal e As Gizmox.WebGUI.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub PasswordConfig_FormClosed(ByVal sender As Object, ByVal e As Gizmox.WebGUI.Forms.FormClosedEventArgs) Handles Me.FormClosed
         ' Fires only when the rules held in _config fail the minimums, whether or not a save
         ' happened.
         If Me.OnCloseWithoutSave IsNot Nothing AndAlso Not CheckRegrasMinimas(False) Then

@@ -149,7 +149,7 @@ Public Class PasswordConfig
         Close()
         Dispose()
     End Sub
-    Private Sub JAlterarPassword_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
+    Private Sub PasswordConfig_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
         ' Runs whenever the form closes, including after a save, but invokes the callback only
         ' when it is set and _config fails the minimum check.
         If OnCloseWithoutSave IsNot Nothing AndAlso Not CheckRegrasMinimas(False) Then
