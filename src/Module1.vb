@@ -17,10 +17,10 @@ Module UIExtensions
         Try
             ' Children are copied to a list first because disposing a child can change
             ' control.Controls, which would break enumeration over the live collection.
-            Dim nCopyChildren = (From c As Gizmox.WebGUI.Forms.Control In control.Controls
+            Dim children = (From c As Gizmox.WebGUI.Forms.Control In control.Controls
                                 Select c).ToList()
 
-            For Each c In nCopyChildren
+            For Each c In children
                 ' Recursion runs before the child's own disposal, so the deepest descendants are
                 ' released first.
                 If c.HasChildren Then DisposeChildren(c)

@@ -11,7 +11,7 @@ Module UIExtensions
         Try
             ' Copied to a list because disposing children changes Controls while it is being
             ' enumerated.
-            Dim items = control.Controls.Cast(Of Control).Select(Function(c) c).ToList()
+            Dim items = control.Controls.Cast(Of Control).ToList()
 
             For Each c As Control In items
                 If c.HasChildren Then

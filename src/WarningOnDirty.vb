@@ -168,12 +168,12 @@ Partial Public Class WarningOnDirty
 
         ' For example, an original of "btn" gives "btn AlertGravar", while an empty original gives
         ' " AlertGravar" with a leading space.
-        Dim getNewTemplate As String = String.Join(" ", gWOriginalStyle, gWStyle)
+        Dim newTemplate As String = String.Join(" ", gWOriginalStyle, gWStyle)
 
         ' Comparing first avoids forcing a restyle on every change event once the control is
         ' already painted.
-        If gCtrl.CustomTemplate <> getNewTemplate Then
-            gCtrl.CustomTemplate = getNewTemplate
+        If gCtrl.CustomTemplate <> newTemplate Then
+            gCtrl.CustomTemplate = newTemplate
             MilaLia.Core.Web.Style.Styler.ForceApply(gCtrl)
         End If
         If _dirtyChangedExternalAction IsNot Nothing Then _dirtyChangedExternalAction.Invoke()
