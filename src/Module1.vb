@@ -18,7 +18,7 @@ Module UIExtensions
             ' Children are copied to a list first because disposing a child can change
             ' control.Controls, which would break enumeration over the live collection.
             Dim children = (From c As Gizmox.WebGUI.Forms.Control In control.Controls
-                                Select c).ToList()
+                           Select c).ToList()
 
             For Each c In children
                 ' Recursion runs before the child's own disposal, so the deepest descendants are
